@@ -37,6 +37,8 @@ Public Class class_h_db
         End Select
 
         Try
+            ' Made on first use, so that the program also starts where OleDb is missing (Mono).
+            If Allgemein.v_db Is Nothing Then Allgemein.v_db = New OleDbConnection
             Allgemein.v_db.ConnectionString = connection_string
             If Allgemein.v_db.State <> ConnectionState.Open Then
                 Allgemein.v_db.Open()

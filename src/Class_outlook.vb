@@ -11,7 +11,7 @@ Public Class Class_outlook
     ''' <param name="xtext"></param>
     ''' <param name="xfehler"></param>
     ''' <remarks></remarks>
-    Public Sub status(ByVal xtext As String, ByVal xfehler As Boolean)
+    Public Sub status(ByVal xtext As String, Optional ByVal xfehler As Boolean = False)
 
         ' Each message replaces the previous one. Red marks an error, navy marks ordinary
         ' progress.

@@ -49,7 +49,7 @@ Module Allgemein
     Public v_db_name As String
     Public v_db_user As String = ""
     Public v_db_pwd As String = ""
-    Public v_db As New OleDb.OleDbConnection
+    Public v_db As OleDb.OleDbConnection
     Public v_db_typ As Integer
 
     Public dt_folder As New DataTable

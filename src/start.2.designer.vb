@@ -1,4 +1,0 @@
-Partial Class start
-    Inherits System.Windows.Forms.Form
-
-End Class
