@@ -195,8 +195,8 @@ Partial Public Class start
                 FolderName = folder.entryid
                 storeid = folder.storeid
             Catch ex As Exception
-                folder_entryid.Text = ""
-                folder_Storeid.Text = ""
+                folder_destination_entryid.Text = ""
+                folder_destination_Storeid.Text = ""
                 Exit Sub
             End Try
 

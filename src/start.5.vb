@@ -228,12 +228,13 @@ Partial Public Class start
                             ' above compares against the source folder's own name.
                             xobj_item2.Folders.Add(folder_structure_source.Text)
 
-                            ' The loop exits on its first pass, so xobj_item2 becomes Folders(1).
-                            ' The name check below stops the copy if that folder does not carry
-                            ' the source name.
+                            ' The new folder is the one with the source's name. The name check
+                            ' below stops the copy if it was not found.
                             For d = 1 To xobj_item2.folders.Count
-                                xobj_item2 = xobj_item2.Folders(d)
-                                Exit For
+                                If xobj_item2.Folders(d).name = folder_structure_source.Text Then
+                                    xobj_item2 = xobj_item2.Folders(d)
+                                    Exit For
+                                End If
                             Next
 
                             If xobj_item2.name <> folder_structure_source.Text Then

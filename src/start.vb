@@ -243,7 +243,7 @@ Partial Public Class start
             Me.Cursor = Cursors.WaitCursor
             Application.DoEvents()
             vanz_verzeichnisse = 0
-            varray_verzeichnisse.Initialize()
+            Array.Clear(varray_verzeichnisse, 0, varray_verzeichnisse.Length)
 
             varray_verzeichnisse(0) = Class_outlook.folder_path(folder.name)
             Class_outlook.get_subfolders(folder)
