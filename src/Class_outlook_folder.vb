@@ -378,10 +378,10 @@ Exit_Function:
     ''' <param name="objfolder"></param>
     ''' <param name="objfolder_destination"></param>
     ''' <remarks></remarks>
-    Public Sub subfolders_copy(ByVal objfolder, ByVal objfolder_destination)
+    Public Sub subfolders_copy(ByVal objfolder, ByVal objfolder_destination, Optional ByVal xname = "")
         ' Recreates the folder tree of objfolder under objfolder_destination, by name only. No
         ' items are moved. Existing folders with the same name are reused and descended into, so a
-        ' second run adds nothing.
+        ' second run adds nothing. With xname, only the subfolder of that name and its tree.
         Dim vasdf, vasdfdest, vdest_folder As Object
         Dim m, n As Integer
         Dim xcheck As Boolean
@@ -393,6 +393,7 @@ Exit_Function:
             For m = 1 To objfolder.folders.Count
 
                 vasdf = objfolder.Folders(m) 'Folder-Names gefunden, zum vergleichen gehen wir da noch einmal raus
+                If xname <> "" And vasdf.name <> xname Then Continue For
 
                 xcheck = False
                 ' Check auf vorhandenen Ordner

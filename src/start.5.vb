@@ -3,8 +3,8 @@ Partial Public Class start
 
     ''' <summary>
     ''' Copies the folder tree of the chosen source under the chosen destination. With the
-    ''' subfolders box checked, only the rows ticked in the grid are meant to be copied, straight
-    ''' under the destination. Otherwise the source folder itself is created first and its whole
+    ''' subfolders box checked, only the rows ticked in the grid are copied, straight under the
+    ''' destination. Otherwise the source folder itself is created first and its whole
     ''' tree goes under it.
     ''' </summary>
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
@@ -265,8 +265,14 @@ Partial Public Class start
                 Try
 
                     ' Gets the source and either the destination itself or the folder from step 1
-                    ' as the parent.
-                    x_class_outlook.subfolders_copy(xobj_item, xobj_item2)
+                    ' as the parent; in subfolder mode only the ticked subfolders.
+                    If folder_structure_subfolders.Checked = False Then
+                        x_class_outlook.subfolders_copy(xobj_item, xobj_item2)
+                    Else
+                        For i As Integer = 0 To folder_structure_DataGridView.Rows.Count - 1
+                            If folder_structure_DataGridView("select", i).Value = True Then x_class_outlook.subfolders_copy(xobj_item, xobj_item2, folder_structure_DataGridView("name", i).Value)
+                        Next
+                    End If
 
                     x_class_outlook.status("Die Ordnerstruktur wurde angelegt.", False)
 
@@ -589,7 +595,11 @@ Partial Public Class start
             ' Opens the page with the program registered for web links. A failure is ignored.
             Process.Start("https://www.toolhome.example/tools/outlooktool/outlooktool.htm")
         Catch ex As Exception
-
+            ' Mono's shell execute does not reach the desktop's URL opener, so it is called by name.
+            Try
+                Process.Start("xdg-open", "https://www.toolhome.example/tools/outlooktool/outlooktool.htm")
+            Catch ex1 As Exception
+            End Try
         End Try
 
     End Sub
