@@ -146,7 +146,7 @@ Partial Public Class start
                             ' The row is removed only after its folder was deleted, so the grid
                             ' keeps listing every folder that still exists. A failed removal is
                             ' ignored.
-                            folder_delete_DataGridView.Rows.Remove(folder_delete_DataGridView.Rows(i))
+                            folder_delete_DataGridView.Rows(i).DataBoundItem.Delete()
                         Catch ex As Exception
                         End Try
                     End If

@@ -77,13 +77,15 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub DeleteEmpty_ListsEveryEmptyFolderBelowThePickAndDeletesThem()
+    Public Sub DeleteEmpty_ListsEveryEmptyFolderBelowThePickAndDeletesTheTickedOnes()
         Dim root As String = NewStore("Inbox\Leer\", "Inbox\Voll\a.eml:5", "Inbox\Eltern\Kind\", "Archiv\")
         Click(f.Button12, "Mailbox")
         Assert.Equal({"Mailbox\Archiv", "Mailbox\Inbox\Eltern\Kind", "Mailbox\Inbox\Leer"}, Column(f.folder_delete_DataGridView, "path"))
-        Assert.Equal("3 (von 3) Unterordner des Ordners 'Mailbox' wurden gelöscht.", Click(f.Button11, "Ja"))
-        Assert.False(OnDisk(root, "Archiv") Or OnDisk(root, "Inbox\Eltern\Kind") Or OnDisk(root, "Inbox\Leer"))
-        Assert.True(OnDisk(root, "Inbox\Eltern") And OnDisk(root, "Inbox\Voll\a.eml"))
+        Tick(f.folder_delete_DataGridView, "Leer", False)
+        Assert.Equal("2 (von 3) Unterordner des Ordners 'Mailbox' wurden gelöscht.", Click(f.Button11, "Ja"))
+        Assert.False(OnDisk(root, "Archiv") Or OnDisk(root, "Inbox\Eltern\Kind"))
+        Assert.True(OnDisk(root, "Inbox\Leer") And OnDisk(root, "Inbox\Eltern") And OnDisk(root, "Inbox\Voll\a.eml"))
+        Assert.Equal({"Mailbox\Inbox\Leer"}, Column(f.folder_delete_DataGridView, "path"))
     End Sub
 
     <Fact>
