@@ -591,13 +591,14 @@ Partial Public Class start
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
 
+        Dim url As String = "https://www.toolhome.example/tools/outlooktool/outlooktool.htm"
         Try
             ' Opens the page with the program registered for web links. A failure is ignored.
-            Process.Start("https://www.toolhome.example/tools/outlooktool/outlooktool.htm")
+            Process.Start(url)
         Catch ex As Exception
             ' Mono's shell execute does not reach the desktop's URL opener, so it is called by name.
             Try
-                Process.Start("xdg-open", "https://www.toolhome.example/tools/outlooktool/outlooktool.htm")
+                Process.Start("xdg-open", url)
             Catch ex1 As Exception
             End Try
         End Try
