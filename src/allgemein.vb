@@ -97,11 +97,9 @@ Module Allgemein
 
         vini_datei = vprogramm_verzeichnis & Class_h.programm_datei() & ".ini"
 
-        ' vverzeichnis receives a value only on this branch, and start_05 passes it to
-        ' Directory.GetParent.
-        If class_h_file.exists(vini_datei) = False Then
-            vverzeichnis = vprogramm_verzeichnis
-        End If
+        ' vverzeichnis is the program's folder, with or without the ini file; start_05 passes it
+        ' to Directory.GetParent.
+        vverzeichnis = vprogramm_verzeichnis
 
         ' Type 1 is an Access file, 2 is SQL Server, any other value means no database; main sets
         ' 0, so no branch and no connection test runs.

@@ -33,6 +33,8 @@ Public Module Ui
         If StartState IsNot Nothing Then Return
         StartOutlook()
         make_store({"Inbox\"})
+        ' An ini file beside the program, as the program names it, must not stop the start.
+        File.WriteAllText(Class_h.programm_verzeichnis() & Class_h.programm_datei() & ".ini", "")
         Dim ready As New ManualResetEvent(False)
         Dim ui_thread As New Thread(
             Sub()
