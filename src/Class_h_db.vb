@@ -63,10 +63,9 @@ Public Class class_h_db
             If Allgemein.v_db.State <> ConnectionState.Closed Then
                 Allgemein.v_db.Close()
             End If
+            xreturn = True
         Catch ex As Exception
             xreturn = False
-        Finally
-            xreturn = True
         End Try
 
         Return xreturn
@@ -104,6 +103,7 @@ Public Class class_h_db
         Catch ex As Exception
             Class_h.error_description = Err.Description
             Class_h_log.write_log(Allgemein.vlog_eventlog, Allgemein.vlog_file, Allgemein.vlog_table, True, "get_double()", xsql, Err.Description)
+            db_close()
         End Try
 
         Return xreturn
@@ -140,6 +140,7 @@ Public Class class_h_db
         Catch ex As Exception
             Class_h.error_description = Err.Description
             Class_h_log.write_log(Allgemein.vlog_eventlog, Allgemein.vlog_file, Allgemein.vlog_table, True, "get_boolean()", xsql, Err.Description)
+            db_close()
         End Try
 
         Return xreturn
@@ -175,6 +176,7 @@ Public Class class_h_db
         Catch ex As Exception
             Class_h.error_description = Err.Description
             Class_h_log.write_log(Allgemein.vlog_eventlog, Allgemein.vlog_file, Allgemein.vlog_table, True, "get_date()", xsql, Err.Description)
+            db_close()
         End Try
 
         Return xreturn
@@ -211,6 +213,7 @@ Public Class class_h_db
         Catch ex As Exception
             Class_h.error_description = Err.Description
             Class_h_log.write_log(Allgemein.vlog_eventlog, Allgemein.vlog_file, Allgemein.vlog_table, True, "get_sring()", xsql, Err.Description)
+            db_close()
         End Try
 
         Return xreturn
