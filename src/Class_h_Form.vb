@@ -61,6 +61,7 @@ Public Class Class_h_Form
 
             ' The window shape is replaced on every paint.
             f.Region = New Region(gpShape)
+            gpShape.Dispose()
             ' Every WhiteSmoke pixel of the form becomes see-through.
             f.TransparencyKey = Color.WhiteSmoke
 
@@ -77,10 +78,12 @@ Public Class Class_h_Form
             rect = New Rectangle(Allgemein.voffset_schatten, (f.Height - Allgemein.voffset_schatten), f.Width, f.Height)
             Dim bSchatten As New LinearGradientBrush(rect, Color.DarkGray, Color.WhiteSmoke, LinearGradientMode.Vertical)
             e.Graphics.FillRectangle(Brushes.DarkGray, rect)
+            bSchatten.Dispose()
 
             rect = New Rectangle((f.Width - Allgemein.voffset_schatten), Allgemein.voffset_schatten, f.Width, f.Height)
             Dim bSchatten1 As New LinearGradientBrush(rect, Color.DarkGray, Color.WhiteSmoke, LinearGradientMode.Horizontal)
             e.Graphics.FillRectangle(Brushes.DarkGray, rect)
+            bSchatten1.Dispose()
 
         Catch ex As Exception
 
