@@ -157,7 +157,7 @@ Partial Public Class start
 
 
         Catch ex As Exception
-
+            class_out.status("Beim Einlesen der Unterordner ist ein Fehler aufgetreten (" & Err.Description & ").", True)
         End Try
     End Sub
 

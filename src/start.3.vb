@@ -399,10 +399,13 @@ Partial Public Class start
             Application.DoEvents()
 
         Catch ex As Exception
+            c.status("Beim Einlesen der leeren Unterordner ist ein Fehler aufgetreten (" & Err.Description & ").", True)
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End Try
 
-        ' The outer catch swallows errors silently, so these lines run on success and on failure
-        ' and always reset the status and the cursor.
+        ' The catch shows the error and resets the cursor itself, so these lines run on success
+        ' and reset the status and the cursor.
         c.status("", False)
         Me.Cursor = Cursors.Default
         Application.DoEvents()

@@ -109,15 +109,15 @@ Partial Public Class start
             Try
                 ' Runs from the last row to the first because each deleted row is removed from the
                 ' grid inside the loop. A forward loop would shift the later rows up after a
-                ' removal and skip the next one.
+                ' removal and skip the next one. The tabs take no clicks until the loop ends.
+                TabControl1.Enabled = False
                 For i = folder_delete_DataGridView.Rows.Count - 1 To 0 Step -1
 
                     If folder_delete_DataGridView("select", i).Value = True Then
                         ' The counter follows the backward loop. With 3 rows all selected, the
                         ' first message shows 3/3 and the last shows 1/3.
                         outlook_class.status("Ordner '" & folder_delete_DataGridView("name", i).Value & " löschen (" & i + 1 & "/" & rows_total & ") ... ", False)
-                        ' Lets the status text repaint before the blocking COM delete. Pending
-                        ' clicks on the grid or the checkboxes can also run here.
+                        ' Lets the status text repaint before the blocking COM delete.
                         Application.DoEvents()
                         '-- Lesen
                         Try
@@ -163,6 +163,8 @@ Partial Public Class start
             Catch ex As Exception
                 outlook_class.status("Beim Löschen ist ein Fehler aufgetreten (" & Err.Description & ").", True)
                 Exit Sub
+            Finally
+                TabControl1.Enabled = True
             End Try
         Catch ex As Exception
             outlook_class.status(Err.Description, True)
@@ -327,8 +329,8 @@ Partial Public Class start
 
 
                 ' Every column named here must exist in dt_folder. A missing name returns Nothing,
-                ' the next access throws, and the outer Catch silently skips the rest of the
-                ' setup.
+                ' the next access throws, and the outer Catch shows the error and skips the rest
+                ' of the setup.
                 With .Columns("ID")
                     .Visible = False
                 End With
@@ -370,7 +372,7 @@ Partial Public Class start
             End With
 
         Catch ex As Exception
-
+            outlook_class.status("Beim Einlesen der Unterordner ist ein Fehler aufgetreten (" & Err.Description & ").", True)
         End Try
     End Sub
 

@@ -443,7 +443,7 @@ Partial Public Class start
 
     Private Sub folder_size_clipboard_btn_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles folder_size_clipboard_btn.Click
 
-        ' On any error the confirmation box is skipped and nothing is reported.
+        ' On any error the confirmation box is skipped and the error is shown instead.
         Try
 
             ' Copies only cell values, without the header row.
@@ -457,7 +457,7 @@ Partial Public Class start
             MsgBox("Daten wurden in die Zwischenablage kopiert.", vbInformation, "Zwischenablage")
 
         Catch ex As Exception
-
+            MsgBox("Die Daten konnten nicht in die Zwischenablage kopiert werden (" & Err.Description & ").", vbCritical, "Zwischenablage")
         End Try
 
     End Sub

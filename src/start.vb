@@ -124,7 +124,6 @@ Partial Public Class start
                 Else
                     Class_outlook.status("Get CurrentItem: " & Err.Description, 1)
                 End If
-                Class_outlook.status("Get CurrentItem: " & Err.Description, 1)
                 Exit Sub
             End Try
             ' This brings the window titled vcaption back to the front after the Outlook folder
