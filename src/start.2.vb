@@ -358,6 +358,8 @@ Partial Public Class start
             If vbYesNocancel = vbNo Then Exit Sub
 
             Try
+                ' The tabs take no clicks until the move ends.
+                TabControl1.Enabled = False
 
                 If subfolder_only.Checked = False Then
                     class_out.status("Ordner '" & folder_source.Text & " verschieben ... ", False)
@@ -420,6 +422,8 @@ Partial Public Class start
             Catch ex As Exception
                 class_out.status("Beim Verschieben ist ein Fehler aufgetreten (" & Err.Description & ").", True)
                 Exit Sub
+            Finally
+                TabControl1.Enabled = True
             End Try
 
 

@@ -190,6 +190,8 @@ Partial Public Class start
             'Outlook
 
             Try
+                ' The tabs take no clicks until the copy ends.
+                TabControl1.Enabled = False
                 If subfolder_only.Checked = False Then
                     c.status("Ordner '" & folder_source.Text & " kopieren ... ", False)
                     ' Lets the status text paint before the copy call blocks the UI thread.
@@ -244,6 +246,8 @@ Partial Public Class start
             Catch ex As Exception
                 c.status("Beim Kopieren ist ein Fehler aufgetreten (" & Err.Description & ").", True)
                 Exit Sub
+            Finally
+                TabControl1.Enabled = True
             End Try
 
         Catch ex As Exception
