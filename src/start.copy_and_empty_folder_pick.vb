@@ -4,13 +4,13 @@ Partial Public Class start
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         ' Ordner kopieren
         Dim c As New Class_outlook
-        Dim error_caption As String
-        Dim fso As String            'entryid
-        Dim fsto As String           'storeid
-        Dim fdo As Object            'Oultook - Object - folder_source
-        Dim fdst As String
-        Dim ftdst As String
-        Dim ftdo As Object
+        Dim msg_caption As String
+        Dim source_entryid As String
+        Dim source_storeid As String
+        Dim source_folder As Object
+        Dim destination_entryid As String
+        Dim destination_storeid As String
+        Dim destination_folder As Object
         Dim msg_result As Integer
         Dim msg_count As Integer
         Dim msg_count_selected As Integer
@@ -29,7 +29,7 @@ Partial Public Class start
             End If
 
             'Meldung
-            error_caption = "Ordner kopieren"
+            msg_caption = "Ordner kopieren"
 
 
             '----------------------------------------------------------------------------------------------------------------------------
@@ -47,13 +47,13 @@ Partial Public Class start
 
             '-----------------------------------
             'Ist Ordner noch vorhanden
-            fso = folder_source_entryid.Text
-            fsto = folder_source_Storeid.Text
+            source_entryid = folder_source_entryid.Text
+            source_storeid = folder_source_Storeid.Text
             Try
                 ' The ids in the text fields may point to a folder that has since been moved or
                 ' deleted. Fetching it here turns that into a message instead of a failure during
                 ' the copy.
-                fdo = objMapi.getfolderfromid(fso, fsto)
+                source_folder = objMapi.getfolderfromid(source_entryid, source_storeid)
             Catch ex As Exception
                 c.status("Auf den Quellordner kann nicht zugegriffen werden (" & Err.Description & ").", True)
                 Exit Sub
@@ -74,10 +74,10 @@ Partial Public Class start
 
             '-----------------------------------
             'Ist Ordner noch vorhanden
-            ftdst = folder_destination_entryid.Text
-            fdst = folder_destination_Storeid.Text
+            destination_entryid = folder_destination_entryid.Text
+            destination_storeid = folder_destination_Storeid.Text
             Try
-                ftdo = objMapi.getfolderfromid(ftdst, fdst)
+                destination_folder = objMapi.getfolderfromid(destination_entryid, destination_storeid)
             Catch ex As Exception
                 c.status("Auf den Zielordner kann nicht zugegriffen werden (" & Err.Description & ").", True)
                 Exit Sub
@@ -88,7 +88,7 @@ Partial Public Class start
             Try
                 ' A folder counts as the same only when both its entryid and its storeid match;
                 ' copying a folder into itself is refused here.
-                If (ftdo.entryid = fdo.entryid And ftdo.storeid = fdo.storeid) Then
+                If (destination_folder.entryid = source_folder.entryid And destination_folder.storeid = source_folder.storeid) Then
                     c.status("Es wurde der gleiche Ordner gewählt.", True)
                     Exit Sub
                 End If
@@ -133,7 +133,7 @@ Partial Public Class start
                 'Kollision von Ordnernamen
 
                 Dim x As Integer
-                Dim y As Object
+                Dim y As Integer
 
                 ' All selected names are checked against the destination before the confirmation
                 ' and before any copy, so one clash aborts without copying anything.
@@ -141,8 +141,8 @@ Partial Public Class start
                     If subfolder_DataGridView.Item("select", x).Value = True Then
                         ' Outlook folder collections are 1-based, so the loop runs from 1 to
                         ' Count.
-                        For y = 1 To ftdo.folders.Count
-                            If ftdo.folders(y).name = subfolder_DataGridView.Item("name", x).Value Then
+                        For y = 1 To destination_folder.folders.Count
+                            If destination_folder.folders(y).name = subfolder_DataGridView.Item("name", x).Value Then
                                 c.status("Der Ordner '" & subfolder_DataGridView.Item("name", x).Value & "' ist bereits vorhanden.", True)
                                 Exit Sub
                             End If
@@ -154,33 +154,33 @@ Partial Public Class start
                 If msg_count_selected = msg_count Then
                     ' vbDefaultButton2 makes No the default, so pressing Enter does not start a
                     ' copy.
-                    msg_result = MsgBox("Sollen alle Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' kopiert werden?", vbQuestion + vbYesNo + vbDefaultButton2, error_caption)
+                    msg_result = MsgBox("Sollen alle Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' kopiert werden?", vbQuestion + vbYesNo + vbDefaultButton2, msg_caption)
                 Else
                     ' Singular and plural wording depend on the selected count.
                     If msg_count_selected = 1 Then
-                        msg_result = MsgBox("Soll " & msg_count_selected & " (von " & msg_count & ") Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' kopiert werden?", vbQuestion + vbYesNo + vbDefaultButton2, error_caption)
+                        msg_result = MsgBox("Soll " & msg_count_selected & " (von " & msg_count & ") Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' kopiert werden?", vbQuestion + vbYesNo + vbDefaultButton2, msg_caption)
                     Else
-                        msg_result = MsgBox("Sollen " & msg_count_selected & " (von " & msg_count & ") Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' kopiert werden?", vbQuestion + vbYesNo + vbDefaultButton2, error_caption)
+                        msg_result = MsgBox("Sollen " & msg_count_selected & " (von " & msg_count & ") Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' kopiert werden?", vbQuestion + vbYesNo + vbDefaultButton2, msg_caption)
                     End If
                 End If
             Else
 
                 'Kollision von Ordnernamen
 
-                Dim x As Object
+                Dim x As Integer
 
-                For x = 1 To ftdo.folders.Count
+                For x = 1 To destination_folder.folders.Count
                     ' For a whole-folder copy, the clash check uses the name shown in
                     ' folder_source, because the copied folder keeps that name under the
                     ' destination.
-                    If ftdo.folders(x).name = folder_source.Text Then
+                    If destination_folder.folders(x).name = folder_source.Text Then
                         c.status("Der Ordner '" & folder_source.Text & "' ist bereits vorhanden.", True)
                         Exit Sub
                     End If
                 Next
 
                 'Sicherheitsabfrage
-                msg_result = MsgBox("Ordner '" & folder_source.Text & "' nach '" & folder_destination.Text & "' kopieren?", vbQuestion + vbYesNo + vbDefaultButton2, error_caption)
+                msg_result = MsgBox("Ordner '" & folder_source.Text & "' nach '" & folder_destination.Text & "' kopieren?", vbQuestion + vbYesNo + vbDefaultButton2, msg_caption)
             End If
 
 
@@ -197,7 +197,7 @@ Partial Public Class start
                     ' Lets the status text paint before the copy call blocks the UI thread.
                     Application.DoEvents()
 
-                    fdo.copyto(ftdo)
+                    source_folder.copyto(destination_folder)
 
                     c.status("Der Ordner '" & folder_source.Text & "' wurde nach '" & folder_destination.Text & "' kopiert.", False)
                 Else
@@ -216,9 +216,9 @@ Partial Public Class start
                             'Quellordner holen
                             Try
                                 ' Each selected subfolder is fetched again by the entryid and
-                                ' storeid stored in its grid row. This overwrites fdo, so the
-                                ' parent folder object is no longer held after this point.
-                                fdo = objMapi.getfolderfromid(subfolder_DataGridView.Item("entryid", i).Value, subfolder_DataGridView.Item("storeid", i).Value)
+                                ' storeid stored in its grid row. This overwrites source_folder,
+                                ' so the parent folder object is no longer held after this point.
+                                source_folder = objMapi.getfolderfromid(subfolder_DataGridView.Item("entryid", i).Value, subfolder_DataGridView.Item("storeid", i).Value)
                             Catch ex As Exception
                                 c.status("Auf den Quellordner '" & subfolder_DataGridView.Item("name", i).Value & "' kann nicht zugegriffen werden (" & Err.Description & ").", True)
                                 ' The copy stops at the first failure. Subfolders copied before it
@@ -228,7 +228,7 @@ Partial Public Class start
 
                             'kopieren
                             Try
-                                fdo.copyto(ftdo)
+                                source_folder.copyto(destination_folder)
                             Catch ex As Exception
                                 c.status("Beim Kopieren (" & (i + 1) & "/" & msg_count & ") des Ordners '" & subfolder_DataGridView.Item("name", i).Value & "' ist ein Fehler aufgetreten (" & Err.Description & ").", True)
                                 Exit Sub
@@ -286,21 +286,15 @@ Partial Public Class start
             End If
 
             'Meldung
-            Dim error_caption As String = "Leere Ordner" 'Überschrift
+            Dim msg_caption As String = "Leere Ordner" 'Überschrift
 
-            Try
-
-            Catch ex As Exception
-
-            End Try
-
-            Dim qdo As Object 'das quellfolder-objekt
-            Dim qeid, qtid As String
+            Dim source_folder As Object
+            Dim source_entryid, source_storeid As String
 
             Try
                 ' If the user cancels the dialog, PickFolder returns Nothing. Reading entryid
                 ' below then throws, and the catch clears the stored ids.
-                qdo = objMapi.PickFolder
+                source_folder = objMapi.PickFolder
             Catch ex As Exception
                 c.status("Folder select: " & Err.Description, True)
                 Exit Sub
@@ -310,8 +304,8 @@ Partial Public Class start
             AppActivate(Allgemein.vcaption)
 
             Try
-                qeid = qdo.entryid
-                qtid = qdo.storeid
+                source_entryid = source_folder.entryid
+                source_storeid = source_folder.storeid
             Catch ex As Exception
                 folder_delete_source_entryid.Text = ""
                 folder_delete_source_storeid.Text = ""
@@ -324,9 +318,9 @@ Partial Public Class start
             Application.DoEvents()
 
             'Source einlesen
-            folder_delete_source_entryid.Text = qeid
-            folder_delete_source_storeid.Text = qtid
-            folder_delete_source.Text = qdo.name
+            folder_delete_source_entryid.Text = source_entryid
+            folder_delete_source_storeid.Text = source_storeid
+            folder_delete_source.Text = source_folder.name
 
             'Checkboxen initialisieren
             subfolder_only.Visible = True
@@ -346,7 +340,7 @@ Partial Public Class start
 
             ' Rows from an earlier pick were cleared above, so they do not mix with this folder's
             ' results.
-            c.get_empty_subfolders(qdo)
+            c.get_empty_subfolders(source_folder)
 
             'DataGrid-DataSource
 
