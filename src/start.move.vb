@@ -14,12 +14,8 @@ Partial Public Class start
 
             'Systax für den Ordner-Selektier-Button
             Dim Title As String = "Outlook Select Folder"
-            Dim FolderName As String
+            Dim entryid As String
             Dim storeid As String
-            Try
-            Catch ex As Exception
-            End Try
-
             Dim folder
             Try
                 folder = objMapi.PickFolder   'display the Outlook 'Select Folder' dialog
@@ -35,7 +31,7 @@ Partial Public Class start
             Try
                 ' If the dialog is cancelled, folder is Nothing and this late-bound access throws.
                 ' The catch then clears the stored IDs and leaves.
-                FolderName = folder.entryid
+                entryid = folder.entryid
                 storeid = folder.storeid
             Catch ex As Exception
                 folder_source_entryid.Text = ""
@@ -43,7 +39,7 @@ Partial Public Class start
                 Exit Sub
             End Try
 
-            folder_source_entryid.Text = FolderName
+            folder_source_entryid.Text = entryid
             folder_source_Storeid.Text = storeid
             folder_source.Text = folder.name
 
@@ -53,18 +49,18 @@ Partial Public Class start
             dt_folder.Clear()
             ' The Outlook Folders collection is indexed from 1 to Count.
             For i = 1 To folder.folders.Count
-                Dim temp_folder = folder.Folders(i)
-                Dim row3 As DataRow = dt_folder.NewRow
+                Dim sub_folder = folder.Folders(i)
+                Dim row As DataRow = dt_folder.NewRow
 
-                row3("name") = temp_folder.name
-                row3("entryid") = temp_folder.entryid
-                row3("storeid") = temp_folder.storeid
-                row3("path") = class_out.folder_path(temp_folder)
+                row("name") = sub_folder.name
+                row("entryid") = sub_folder.entryid
+                row("storeid") = sub_folder.storeid
+                row("path") = class_out.folder_path(sub_folder)
 
                 ' Every subfolder starts out selected, so by default the whole list is moved.
-                row3("select") = True
+                row("select") = True
 
-                dt_folder.Rows.Add(row3)
+                dt_folder.Rows.Add(row)
             Next
 
             subfolder_only.Checked = True
@@ -174,12 +170,8 @@ Partial Public Class start
 
             'Systax für den Ordner-Selektier-Button
             Dim Title As String = "Zielordner wählen"
-            Dim FolderName As String
+            Dim entryid As String
             Dim storeid As String
-            Try
-            Catch ex As Exception
-            End Try
-
             Dim folder
             Try
                 folder = objMapi.PickFolder   'display the Outlook 'Select Folder' dialog
@@ -192,7 +184,7 @@ Partial Public Class start
 
 
             Try
-                FolderName = folder.entryid
+                entryid = folder.entryid
                 storeid = folder.storeid
             Catch ex As Exception
                 folder_destination_entryid.Text = ""
@@ -200,7 +192,7 @@ Partial Public Class start
                 Exit Sub
             End Try
 
-            folder_destination_entryid.Text = FolderName
+            folder_destination_entryid.Text = entryid
             folder_destination_Storeid.Text = storeid
 
             folder_destination.Text = folder.name
@@ -223,7 +215,7 @@ Partial Public Class start
 
             'Systax für Abfragen
             Dim Title As String = "Ordner verschieben"
-            Dim vbYesNocancel As Integer
+            Dim reply As Integer
 
             'Quellordner
             '###########################################################################################################################
@@ -326,12 +318,12 @@ Partial Public Class start
                 'Sicherheitsabfrage
                 '################################################################
                 If subfolder_only_count = subfolder_only_all Then
-                    vbYesNocancel = MsgBox("Sollen alle Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' verschoben werden?", vbYesNo Or vbQuestion Or vbDefaultButton2, Title)
+                    reply = MsgBox("Sollen alle Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' verschoben werden?", vbYesNo Or vbQuestion Or vbDefaultButton2, Title)
                 Else
                     If subfolder_only_count = 1 Then
-                        vbYesNocancel = MsgBox("Soll " & subfolder_only_count & " (von " & subfolder_only_all & ") Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' verschoben werden?", vbYesNo Or vbQuestion Or vbDefaultButton2, Title)
+                        reply = MsgBox("Soll " & subfolder_only_count & " (von " & subfolder_only_all & ") Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' verschoben werden?", vbYesNo Or vbQuestion Or vbDefaultButton2, Title)
                     Else
-                        vbYesNocancel = MsgBox("Sollen " & subfolder_only_count & " (von " & subfolder_only_all & ") Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' verschoben werden?", vbYesNo Or vbQuestion Or vbDefaultButton2, Title)
+                        reply = MsgBox("Sollen " & subfolder_only_count & " (von " & subfolder_only_all & ") Unterordner des Ordners '" & folder_source.Text & "' nach '" & folder_destination.Text & "' verschoben werden?", vbYesNo Or vbQuestion Or vbDefaultButton2, Title)
                     End If
                 End If
             Else
@@ -350,12 +342,12 @@ Partial Public Class start
 
                 'Sicherheitsabfrage
                 '################################################################
-                vbYesNocancel = MsgBox("Ordner '" & folder_source.Text & "' nach '" & folder_destination.Text & "' verschieben?", vbYesNo Or vbQuestion Or vbDefaultButton2, Title)
+                reply = MsgBox("Ordner '" & folder_source.Text & "' nach '" & folder_destination.Text & "' verschieben?", vbYesNo Or vbQuestion Or vbDefaultButton2, Title)
             End If
 
             ' Every dialog is Yes/No with the second button as default, so pressing Enter answers
             ' No and nothing is moved.
-            If vbYesNocancel = vbNo Then Exit Sub
+            If reply = vbNo Then Exit Sub
 
             Try
                 ' The tabs take no clicks until the move ends.
