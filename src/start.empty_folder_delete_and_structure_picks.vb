@@ -223,12 +223,6 @@ Partial Public Class start
             Dim objSubFolder As Object
 
             Try
-
-            Catch ex As Exception
-
-            End Try
-
-            Try
                 objFolder = objMapi.PickFolder
             Catch ex As Exception
                 outlook_class.status("Folder select: " & Err.Description, True)
@@ -237,7 +231,7 @@ Partial Public Class start
 
             '=================================================
 
-            AppActivate(vCaption)
+            AppActivate(vcaption)
 
             '=================================================
             Dim objFolderEntryId As String
@@ -290,14 +284,14 @@ Partial Public Class start
             ' SUBFOLDER DATAGRIDVIEW
             With Allgemein.f.folder_structure_DataGridView
                 .AutoGenerateColumns = True
-                Dim dataView_SourceMail As New DataView
-                With dataView_SourceMail
+                Dim dv_folder As New DataView
+                With dv_folder
                     .Table = dt_folder
                     ' The grid shows a view sorted by path, so grid row order can differ from row
                     ' order in dt_folder.
                     .Sort = "path"
                 End With
-                .DataSource = dataView_SourceMail
+                .DataSource = dv_folder
 
                 ' Always true at this point, because the checkbox was just set to True above, so
                 ' the grid is enabled.
@@ -396,12 +390,6 @@ Partial Public Class start
             Dim objFolder As Object
 
             Try
-
-            Catch ex As Exception
-
-            End Try
-
-            Try
                 objFolder = objMapi.PickFolder
             Catch ex As Exception
                 outlook_class.status("Folder select: " & Err.Description, True)
@@ -410,7 +398,7 @@ Partial Public Class start
 
             '=================================================
 
-            AppActivate(vCaption)
+            AppActivate(vcaption)
 
             '=================================================
             Dim objFolderEntryId As String
