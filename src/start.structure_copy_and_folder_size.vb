@@ -11,20 +11,17 @@ Partial Public Class start
 
         ' vorhandene Ordnerstruktur kopieren
 
-        Dim xcancel As Boolean
-        Dim ja As Integer
-        Dim x As Integer
-        Dim Ausgabe As Integer
+        Dim xselected As Integer
+        Dim xrows As Integer
+        Dim xreply As Integer
 
-        Dim xobj_item As Object
-        Dim xobj_item2 As Object
+        Dim xsource_folder As Object
+        Dim xdestination_folder As Object
 
-        Dim xentryid As String
-        Dim xstoreid As String
-        Dim xentryid2 As String
-        Dim xstoreid2 As String
-
-        Dim xcheckbox As System.Windows.Forms.DataGridViewCheckBoxCell
+        Dim xsource_entryid As String
+        Dim xsource_storeid As String
+        Dim xdestination_entryid As String
+        Dim xdestination_storeid As String
 
         Dim ok As Boolean
 
@@ -60,15 +57,15 @@ Partial Public Class start
                 Exit Sub
             End If
 
-            xentryid = folder_structure_source_entryid.Text
-            xstoreid = folder_structure_source_storeid.Text
+            xsource_entryid = folder_structure_source_entryid.Text
+            xsource_storeid = folder_structure_source_storeid.Text
 
 
             ' ** item (ordner) **
 
             Try
                 'ordner holen
-                xobj_item = objMapi.getfolderfromid(xentryid, xstoreid)
+                xsource_folder = objMapi.getfolderfromid(xsource_entryid, xsource_storeid)
 
             Catch ex As Exception
 
@@ -94,15 +91,15 @@ Partial Public Class start
                 Exit Sub
             End If
 
-            xentryid2 = folder_structure_destination_entryid.Text
-            xstoreid2 = folder_structure_destination_storeid.Text
+            xdestination_entryid = folder_structure_destination_entryid.Text
+            xdestination_storeid = folder_structure_destination_storeid.Text
 
 
             ' ** item (ordner) **
 
             Try
                 'ordner holen
-                xobj_item2 = objMapi.getfolderfromid(xentryid2, xstoreid2)
+                xdestination_folder = objMapi.getfolderfromid(xdestination_entryid, xdestination_storeid)
 
             Catch ex As Exception
 
@@ -119,7 +116,7 @@ Partial Public Class start
             Try
                 ' Refuses only when both entry id and store id match, so a folder with the same
                 ' entry id in another store is still accepted as a destination.
-                If xobj_item2.entryid = xobj_item.entryid And xobj_item2.storeid = xobj_item.storeid Then
+                If xdestination_folder.entryid = xsource_folder.entryid And xdestination_folder.storeid = xsource_folder.storeid Then
 
                     x_class_outlook.status("Es wurde der gleiche Ordner gewählt.", True)
                     Exit Sub
@@ -139,7 +136,7 @@ Partial Public Class start
             '********************************************************************************************************
 
 
-            ja = 0
+            xselected = 0
 
             If folder_structure_subfolders.Checked = True Then
 
@@ -149,40 +146,40 @@ Partial Public Class start
                     Exit Sub
                 End If
 
-                x = folder_structure_DataGridView.Rows.Count
+                xrows = folder_structure_DataGridView.Rows.Count
 
                 For i As Integer = 0 To folder_structure_DataGridView.Rows.Count - 1
 
-                    ' Counts the rows whose "select" cell is ticked. x keeps the total for the
-                    ' "(von x)" text.
+                    ' Counts the rows whose "select" cell is ticked. xrows keeps the total for the
+                    ' "(von n)" text.
                     If folder_structure_DataGridView("select", i).Value = True Then
-                        ja = ja + 1
+                        xselected = xselected + 1
                     End If
 
                 Next
 
-                If ja = 0 Then
+                If xselected = 0 Then
                     x_class_outlook.status("Es wurden keine Unterordner selektiert.", True)
                     Exit Sub
                 End If
 
-                ' ja equal to the row count means every subfolder is ticked, so the question says
-                ' "all". For example, 1 of 5 uses the singular text and 3 of 5 the plural text.
-                If ja = x Then
-                    Ausgabe = MsgBox("Sollen alle Unterordner des Ordners '" & folder_structure_source.Text & "' unter '" & folder_structure_destination.Text & "' angelegt werden?" _
+                ' xselected equal to the row count means every subfolder is ticked, so the question
+                ' says "all". For example, 1 of 5 uses the singular text and 3 of 5 the plural text.
+                If xselected = xrows Then
+                    xreply = MsgBox("Sollen alle Unterordner des Ordners '" & folder_structure_source.Text & "' unter '" & folder_structure_destination.Text & "' angelegt werden?" _
                                      , vbYesNo + vbQuestion + vbDefaultButton2, Funktionsname)
                 Else
-                    If ja = 1 Then
-                        Ausgabe = MsgBox("Soll " & ja & " (von " & x & ") Unterordner des Ordners '" & folder_structure_source.Text & "' unter '" & folder_structure_destination.Text & "' angelegt werden?" _
+                    If xselected = 1 Then
+                        xreply = MsgBox("Soll " & xselected & " (von " & xrows & ") Unterordner des Ordners '" & folder_structure_source.Text & "' unter '" & folder_structure_destination.Text & "' angelegt werden?" _
                                      , vbYesNo + vbQuestion + vbDefaultButton2, Funktionsname)
                     Else
-                        Ausgabe = MsgBox("Sollen " & ja & " (von " & x & ") Unterordner des Ordners '" & folder_structure_source.Text & "' unter '" & folder_structure_destination.Text & "' angelegt werden?" _
+                        xreply = MsgBox("Sollen " & xselected & " (von " & xrows & ") Unterordner des Ordners '" & folder_structure_source.Text & "' unter '" & folder_structure_destination.Text & "' angelegt werden?" _
                                      , vbYesNo + vbQuestion + vbDefaultButton2, Funktionsname)
                     End If
                 End If
 
             Else
-                Ausgabe = MsgBox("Soll der Ordner '" & folder_structure_source.Text & "' unter '" & folder_structure_destination.Text & "' mit allen Unterordnern angelegt werden?" _
+                xreply = MsgBox("Soll der Ordner '" & folder_structure_source.Text & "' unter '" & folder_structure_destination.Text & "' mit allen Unterordnern angelegt werden?" _
                                      , vbYesNo + vbQuestion + vbDefaultButton2, Funktionsname)
             End If
 
@@ -192,7 +189,7 @@ Partial Public Class start
             '********************************************************************************************************
 
 
-            If Ausgabe = vbNo Then
+            If xreply = vbNo Then
                 Exit Sub
             Else
 
@@ -213,9 +210,9 @@ Partial Public Class start
                         ' Outlook folder collections start at 1. An existing folder with the
                         ' source's name is reused instead of adding a second one, and step 2 then
                         ' fills that folder.
-                        For j = 1 To xobj_item2.folders.Count
-                            If xobj_item2.folders(j).name = xobj_item.name Then
-                                xobj_item2 = xobj_item2.folders(j)
+                        For j = 1 To xdestination_folder.folders.Count
+                            If xdestination_folder.folders(j).name = xsource_folder.name Then
+                                xdestination_folder = xdestination_folder.folders(j)
                                 ok = True
                                 Exit For
                             End If
@@ -226,18 +223,18 @@ Partial Public Class start
 
                             ' The new folder is named from the source text box, while the lookup
                             ' above compares against the source folder's own name.
-                            xobj_item2.Folders.Add(folder_structure_source.Text)
+                            xdestination_folder.Folders.Add(folder_structure_source.Text)
 
                             ' The new folder is the one with the source's name. The name check
                             ' below stops the copy if it was not found.
-                            For d = 1 To xobj_item2.folders.Count
-                                If xobj_item2.Folders(d).name = folder_structure_source.Text Then
-                                    xobj_item2 = xobj_item2.Folders(d)
+                            For d = 1 To xdestination_folder.folders.Count
+                                If xdestination_folder.Folders(d).name = folder_structure_source.Text Then
+                                    xdestination_folder = xdestination_folder.Folders(d)
                                     Exit For
                                 End If
                             Next
 
-                            If xobj_item2.name <> folder_structure_source.Text Then
+                            If xdestination_folder.name <> folder_structure_source.Text Then
                                 x_class_outlook.status("Beim Anlegen des Ordners '" & folder_structure_source.Text & " ist ein Fehler aufgetreten (neu angelegten Ordner nicht gefunden).", True)
                                 Exit Sub
                             End If
@@ -267,10 +264,10 @@ Partial Public Class start
                     ' Gets the source and either the destination itself or the folder from step 1
                     ' as the parent; in subfolder mode only the ticked subfolders.
                     If folder_structure_subfolders.Checked = False Then
-                        x_class_outlook.subfolders_copy(xobj_item, xobj_item2)
+                        x_class_outlook.subfolders_copy(xsource_folder, xdestination_folder)
                     Else
                         For i As Integer = 0 To folder_structure_DataGridView.Rows.Count - 1
-                            If folder_structure_DataGridView("select", i).Value = True Then x_class_outlook.subfolders_copy(xobj_item, xobj_item2, folder_structure_DataGridView("name", i).Value)
+                            If folder_structure_DataGridView("select", i).Value = True Then x_class_outlook.subfolders_copy(xsource_folder, xdestination_folder, folder_structure_DataGridView("name", i).Value)
                         Next
                     End If
 
@@ -366,14 +363,6 @@ Partial Public Class start
 
             Dim objordner As Object
             Dim strEntryID, strStoreID As String
-            Try
-
-
-            Catch ex As Exception
-
-            End Try
-
-
             Try
                 ' If the picker is closed without a choice, reading entryid below fails. The id
                 ' boxes are then cleared and the run ends without a message.
