@@ -6,7 +6,7 @@ Partial Public Class start
     ''' store of its folder.
     ''' </summary>
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
-        Dim Class_outlook As New Class_outlook
+        Dim outlook_class As New Class_outlook
         Dim prozedurname As String
         Dim text As String
         Dim oitem As Object, oparent As Object
@@ -16,14 +16,14 @@ Partial Public Class start
 
 
         Try
-            Class_outlook.status("", False)
+            outlook_class.status("", False)
             CurrentItem_info_text.Text = ""
 
             prozedurname = "Outlook Item Info"
 
             ' -- wenn Outlook nicht initialisiert ist, wird es geöffnet
             If IsNothing(objOutlook) Then
-                If Not Class_outlook.outlook_initialize Then Exit Sub
+                If Not outlook_class.outlook_initialize Then Exit Sub
             End If
 
             Try
@@ -32,7 +32,7 @@ Partial Public Class start
                 oitem = objOutlook.activeinspector.CurrentItem
 
             Catch ex As System.Exception
-                Class_outlook.status("Es wurde kein geöffnetes Outlook Element gefunden.", 1)
+                outlook_class.status("Es wurde kein geöffnetes Outlook Element gefunden.", True)
                 Exit Sub
             End Try
 
@@ -43,7 +43,7 @@ Partial Public Class start
             item_folder_storeid = oparent.storeid
 
             ' Parent ermitteln
-            folder_pfad = Class_outlook.folder_path(oparent)
+            folder_pfad = outlook_class.folder_path(oparent)
 
             text = ""
             Try
@@ -72,7 +72,7 @@ Partial Public Class start
             Catch ex As Exception
             End Try
             Try
-                text = text & "Class: " & oitem.class & " " & Class_outlook.item_class(oitem.class) & vbCrLf
+                text = text & "Class: " & oitem.class & " " & outlook_class.item_class(oitem.class) & vbCrLf
             Catch ex As System.Exception
             End Try
             text = text & vbCrLf
@@ -86,7 +86,7 @@ Partial Public Class start
             CurrentItem_info_text.Text = text
 
         Catch ex As System.Exception
-            Class_outlook.status("Get CurrentItem: " & Err.Description, 1)
+            outlook_class.status("Get CurrentItem: " & Err.Description, True)
         End Try
 
     End Sub
@@ -96,7 +96,7 @@ Partial Public Class start
     ''' shows its details.
     ''' </summary>
     Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
-        Dim Class_outlook As New Class_outlook
+        Dim outlook_class As New Class_outlook
         Dim prozedurname As String
         Dim text As String
         Dim sel_entryid As String
@@ -105,13 +105,13 @@ Partial Public Class start
         Dim folder As Object
 
         Try
-            Class_outlook.status("", False)
+            outlook_class.status("", False)
 
             prozedurname = "Outlook Select Folder"
 
             ' -- wenn Outlook nicht initialisiert ist, wird es geöffnet
             If IsNothing(objOutlook) Then
-                If Not Class_outlook.outlook_initialize Then Exit Sub
+                If Not outlook_class.outlook_initialize Then Exit Sub
             End If
 
             Try
@@ -120,9 +120,9 @@ Partial Public Class start
                 folder = objMapi.PickFolder()
             Catch ex As System.Exception
                 If Err.Description = "Die Objektvariable oder die With-Blockvariable wurde nicht festgelegt." Then
-                    Class_outlook.status("Kein geöffnetes Outlook Element gefunden.", 1)
+                    outlook_class.status("Kein geöffnetes Outlook Element gefunden.", True)
                 Else
-                    Class_outlook.status("Get CurrentItem: " & Err.Description, 1)
+                    outlook_class.status("Get CurrentItem: " & Err.Description, True)
                 End If
                 Exit Sub
             End Try
@@ -147,7 +147,7 @@ Partial Public Class start
             Folder_info_text.Text = ""
 
             ' Parent ermitteln
-            folder_pfad = Class_outlook.folder_path(folder)
+            folder_pfad = outlook_class.folder_path(folder)
 
             text = ""
             Try
@@ -168,7 +168,7 @@ Partial Public Class start
             Catch ex As Exception
             End Try
             Try
-                text = text & "Class: " & folder.class & " " & Class_outlook.item_class(folder.class) & vbCrLf
+                text = text & "Class: " & folder.class & " " & outlook_class.item_class(folder.class) & vbCrLf
             Catch ex As Exception
             End Try
 
@@ -181,17 +181,17 @@ Partial Public Class start
             Folder_info_text.Text = text
 
         Catch ex As System.Exception
-            Class_outlook.status("Folder Select: " & Err.Description, 1)
+            outlook_class.status("Folder Select: " & Err.Description, True)
         End Try
 
-        Class_outlook.status("", True)
+        outlook_class.status("", True)
     End Sub
 
     ''' <summary>
     ''' Lists the subfolders of the picked folder whose last path segment contains the search text.
     ''' </summary>
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
-        Dim Class_outlook As New Class_outlook
+        Dim outlook_class As New Class_outlook
         Dim prozedurname As String
         Dim str_folder As String
         Dim z As Integer
@@ -201,11 +201,11 @@ Partial Public Class start
 
         Try
             Folder_info_text.Text = ""
-            Class_outlook.status("", True)
+            outlook_class.status("", True)
 
             ' An empty search text is rejected before Outlook is started.
             If Len(Folder_search.Text) = 0 Then
-                Class_outlook.status("Es wurde kein Suchstring eingegeben.", 1)
+                outlook_class.status("Es wurde kein Suchstring eingegeben.", True)
                 Exit Sub
             End If
 
@@ -215,17 +215,17 @@ Partial Public Class start
 
             ' -- wenn Outlook nicht initialisiert ist, wird es geöffnet
             If IsNothing(objOutlook) Then
-                If Not Class_outlook.outlook_initialize Then Exit Sub
+                If Not outlook_class.outlook_initialize Then Exit Sub
             End If
 
             ' Both IDs are needed for getfolderfromid. They are only filled by picking a folder.
             If Len(folder_entryid.Text) = 0 Then
-                Class_outlook.status("Es wurde kein Ordner gewählt.", 1)
+                outlook_class.status("Es wurde kein Ordner gewählt.", True)
                 Exit Sub
             End If
 
             If Len(folder_Storeid.Text) = 0 Then
-                Class_outlook.status("Es wurde kein Ordner gewählt.", 1)
+                outlook_class.status("Es wurde kein Ordner gewählt.", True)
                 Exit Sub
             End If
 
@@ -234,7 +234,7 @@ Partial Public Class start
             Try
                 folder = objMapi.getfolderfromid(sel_entryid, sel_storeid)
             Catch ex As System.Exception
-                Class_outlook.status("Auf den Ordner kann nicht zugegriffen werden (" & Err.Description & ").", 1)
+                outlook_class.status("Auf den Ordner kann nicht zugegriffen werden (" & Err.Description & ").", True)
                 Exit Sub
             End Try
 
@@ -244,8 +244,8 @@ Partial Public Class start
             vanz_verzeichnisse = 0
             Array.Clear(varray_verzeichnisse, 0, varray_verzeichnisse.Length)
 
-            varray_verzeichnisse(0) = Class_outlook.folder_path(folder.name)
-            Class_outlook.get_subfolders(folder)
+            varray_verzeichnisse(0) = outlook_class.folder_path(folder.name)
+            outlook_class.get_subfolders(folder)
 
             str_folder = ""
             ' -- Ordnerliste aufbauen
@@ -269,13 +269,13 @@ Partial Public Class start
 
             Folder_info_text.Text = str_folder
             If str_folder = "" Then
-                Class_outlook.status("Keinen entsprechenden Ordner gefunden.", 1)
+                outlook_class.status("Keinen entsprechenden Ordner gefunden.", True)
             Else
-                Class_outlook.status("", True)
+                outlook_class.status("", True)
             End If
 
         Catch ex As System.Exception
-            Class_outlook.status(Err.Description, 1)
+            outlook_class.status(Err.Description, True)
         End Try
 
         ' Every early exit above comes before the wait cursor is set, and the outer Catch falls
