@@ -47,8 +47,6 @@ Public Class class_h_db
         Catch ex As Exception
             xreturn = False
             Class_h.error_description = Err.Description
-        Finally
-
         End Try
 
         Return xreturn
@@ -80,13 +78,11 @@ Public Class class_h_db
         Dim xreturn As Double
         xreturn = -1.0
 
-        Dim x__feldname As String
         Try
             db_open()
 
-            x__feldname = xsql
             cmd = New OleDbCommand
-            cmd.CommandText = x__feldname
+            cmd.CommandText = xsql
             cmd.Connection = Allgemein.v_db
 
             'Abfrage ausführen und prüfen ob NULL
@@ -119,13 +115,11 @@ Public Class class_h_db
         Dim xreturn As Boolean
         xreturn = False
 
-        Dim x__feldname As String
         Try
             db_open()
 
-            x__feldname = xsql
             cmd = New OleDbCommand
-            cmd.CommandText = x__feldname
+            cmd.CommandText = xsql
             cmd.Connection = Allgemein.v_db
 
             'Abfrage ausführen und prüfen ob NULL
@@ -156,13 +150,11 @@ Public Class class_h_db
         Dim xreturn As Date
         xreturn = #1/1/1900#
 
-        Dim x__feldname As String
         Try
             db_open()
 
-            x__feldname = xsql
             cmd = New OleDbCommand
-            cmd.CommandText = x__feldname
+            cmd.CommandText = xsql
             cmd.Connection = Allgemein.v_db
 
             'Abfrage ausführen und prüfen ob NULL

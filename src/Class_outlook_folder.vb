@@ -17,7 +17,6 @@ Partial Public Class Class_outlook
         ' dt_folder. Returns False on error or on cancel during the top folder.
         Dim vreturn As Boolean
         Dim vsource_folder_entryid, vsource_folder_storeid As String
-        Dim vsuche_datum_von, vsuche_datum_bis As String
         Dim vrow As DataRow
         Dim vsize As Double
         Dim vname As String
@@ -139,7 +138,7 @@ Exit_Function:
         ' Adds a row for each folder below objfolder that has no items and no subfolders. The
         ' passed folder itself is never checked. dt_folder is not cleared here.
         Dim vrow As DataRow
-        Dim vfolder, vsub_folder As Object
+        Dim vfolder As Object
         Dim i As Integer
 
         Try
@@ -285,7 +284,7 @@ Exit_Function:
         ' Measures each subfolder depth-first. A folder's row is added before its children are
         ' measured.
         Dim vrow As DataRow
-        Dim vfolder, vsub_folder As Object
+        Dim vfolder As Object
         Dim i As Integer
         Dim vsize As Double
         Dim vname As String
@@ -382,7 +381,7 @@ Exit_Function:
         ' Recreates the folder tree of objfolder under objfolder_destination, by name only. No
         ' items are moved. Existing folders with the same name are reused and descended into, so a
         ' second run adds nothing. With xname, only the subfolder of that name and its tree.
-        Dim vasdf, vasdfdest, vdest_folder As Object
+        Dim vsub_folder, vdest_folder As Object
         Dim m, n As Integer
         Dim xcheck As Boolean
 
@@ -392,14 +391,14 @@ Exit_Function:
 
             For m = 1 To objfolder.folders.Count
 
-                vasdf = objfolder.Folders(m) 'Folder-Names gefunden, zum vergleichen gehen wir da noch einmal raus
-                If xname <> "" And vasdf.name <> xname Then Continue For
+                vsub_folder = objfolder.Folders(m) 'Folder-Names gefunden, zum vergleichen gehen wir da noch einmal raus
+                If xname <> "" And vsub_folder.name <> xname Then Continue For
 
                 xcheck = False
                 ' Check auf vorhandenen Ordner
                 For n = 1 To objfolder_destination.folders.Count
                     With objfolder_destination.folders(n)
-                        If .name = vasdf.name Then
+                        If .name = vsub_folder.name Then
                             xcheck = True 'Wenn im Zielhauptverzeichnis bereits ein Ordner existiert, so lassen wir das Kopieren weg
                             vdest_folder = objfolder_destination.Folders(n) 'Und suchen den richtigen Ordner raus
                             Exit For
@@ -410,14 +409,14 @@ Exit_Function:
 
                 If xcheck = False Then
 
-                    status("Ordner '" & vasdf.name & "' anlegen.", False)
+                    status("Ordner '" & vsub_folder.name & "' anlegen.", False)
                     Application.DoEvents()
 
                     ' The new folder is then located by name in the destination's collection.
-                    objfolder_destination.Folders.Add(vasdf.name)
+                    objfolder_destination.Folders.Add(vsub_folder.name)
                     For n = 1 To objfolder_destination.folders.Count
                         With objfolder_destination.Folders(n)
-                            If .name = vasdf.name Then
+                            If .name = vsub_folder.name Then
                                 vdest_folder = objfolder_destination.Folders(n) 'Und suchen den richtigen Ordner raus
                                 Exit For
                             End If
@@ -425,20 +424,20 @@ Exit_Function:
                     Next
 
                     ' Check
-                    If vdest_folder.name <> vasdf.name Then
-                        status("Beim Anlegen des Ordners '" & vasdf.name & " ist ein Fehler aufgetreten (neu angelegten Ordner nicht gefunden).", True)
+                    If vdest_folder.name <> vsub_folder.name Then
+                        status("Beim Anlegen des Ordners '" & vsub_folder.name & " ist ein Fehler aufgetreten (neu angelegten Ordner nicht gefunden).", True)
                         Exit Sub
                     End If
 
 
                 Else
-                    status("Ordner '" & vasdf.name & "' bereits vorhanden.", False)
+                    status("Ordner '" & vsub_folder.name & "' bereits vorhanden.", False)
                     Application.DoEvents()
                 End If
 
                 ' Descends with the matching destination folder, so the structure is copied at
                 ' every depth.
-                subfolders_copy(vasdf, vdest_folder)
+                subfolders_copy(vsub_folder, vdest_folder)
 
             Next
 
@@ -449,7 +448,7 @@ Exit_Function:
     End Sub
 
     ''' <summary>
-    ''' subfolder ermitteln (nicht rekursiv)
+    ''' subfolder ermitteln (rekursiv)
     ''' </summary>
     ''' <param name="objfolder"></param>
     ''' <remarks></remarks>

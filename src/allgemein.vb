@@ -41,7 +41,7 @@ Module Allgemein
     Public varray_verzeichnisse(100000) As String
     Public vanz_verzeichnisse As Integer
 
-    Public excelworksheet, objOutlook, objMapi As Object
+    Public objExcel, objOutlook, objMapi As Object
     Public vcopy As Boolean = False
     Public vcancel As Boolean = False
 
@@ -291,11 +291,11 @@ Module Allgemein
             ' A failed Excel start leaves start_08 at its default False, which ends the program in
             ' main.
             Try
-                excelworksheet = CreateObject("Excel.application")
+                objExcel = CreateObject("Excel.application")
             Catch ex As Exception
                 xtext_fehler = "MS Excel kann nicht initialisiert werden (" & Err.Description & ")."
                 MsgBox(xtext_fehler, MsgBoxStyle.Critical, vcaption)
-                excelworksheet = Nothing : Exit Function
+                objExcel = Nothing : Exit Function
             End Try
         End If
 
