@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 
 ''' <summary>
-''' One test a job of the window (shared/JOBS.md), through its own buttons.
+''' One test a job of the window, through its own buttons.
 ''' </summary>
 <Collection("Window")>
 Public Class JobTests
